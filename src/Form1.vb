@@ -4,7 +4,7 @@ Public Class Form1
     'variable for testing conditions
     Dim TestString As String
     'sleep declaration
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Long)
+    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Populate COM Ports detected on system
