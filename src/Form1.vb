@@ -20,8 +20,10 @@ Public Class Form1
     End Sub
     Private Sub SerialPortComboBox1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SerialPortComboBox1.Click
         Dim intCounter As Integer
+        Dim chosenPort As Object = SerialPortComboBox1.SelectedItem
 
-        ' The list is rebuilt on every click, so ports added since the form loaded appear.
+        ' The list is rebuilt on every click, so ports added since the form loaded appear; the
+        ' chosen port stays chosen if it is still there.
         SerialPortComboBox1.Items.Clear()
         For intCounter = 0 To My.Computer.Ports.SerialPortNames.Count - 1
             SerialPortComboBox1.Items.Add(My.Computer.Ports.SerialPortNames(intCounter))
@@ -32,6 +34,7 @@ Public Class Form1
         Else
             Button1.Enabled = True
         End If
+        SerialPortComboBox1.SelectedItem = chosenPort
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
