@@ -39,7 +39,10 @@ Public Class Form1Tests
     Public Sub Dispose() Implements IDisposable.Dispose
         form.Dispose()
         For Each p As Process In started
-            p.Kill()
+            Try
+                p.Kill()
+            Catch ex As InvalidOperationException ' it has ended by itself already
+            End Try
             p.WaitForExit()
         Next
         File.Delete(port)
