@@ -17,7 +17,7 @@ Module Dongle
                     ElseIf c <> vbLf Then
                         command &= c
                         If command = "+++" Then
-                            Reply(port, "OK" & vbCr)
+                            Reply(port, Answer(command, args(1)))
                             command = ""
                         End If
                     End If
@@ -31,7 +31,7 @@ Module Dongle
     ' each end in a CR, then an empty line; one closing CR ends the list.
     Private Function Answer(ByVal command As String, ByVal table As String) As String
         Select Case command
-            Case "ATCN"
+            Case "+++", "ATCN"
                 Return "OK" & vbCr
             Case "ATND"
                 Dim reply As String = ""
