@@ -113,7 +113,7 @@ Public Class Form1
 
 
         ' A single read after the fixed wait; anything arriving later is not seen. An empty read
-        ' falls to the Else branch, where X = 0 gives CInt(-1 / 6) = 0 nodes.
+        ' falls to the Else branch, where crCount = 0 gives CInt(-1 / 6) = 0 nodes.
         ResponseString = SerialPort1.ReadExisting
 
 
@@ -127,13 +127,13 @@ Public Class Form1
             TerminalTextBox.Text = TerminalTextBox.Text & ResponseString.Replace(vbCr, vbCrLf) & vbCrLf
             Call Me.Refresh()
 
-            Dim X As Integer
+            Dim crCount As Integer
             Dim i As Integer
-            X = 0
+            crCount = 0
 
             For i = 0 To ResponseString.Count - 1
 
-                If ResponseString.ElementAt(i) = vbCr Then X = X + 1
+                If ResponseString.ElementAt(i) = vbCr Then crCount = crCount + 1
             Next
             ' The count assumes six CR-terminated fields per node plus one closing CR, e.g. 13 CRs
             ' give (13 - 1) / 6 = 2 nodes. CInt rounds rather than truncates, so 10 CRs give 1.5,
@@ -141,12 +141,12 @@ Public Class Form1
             Dim Nodes As Integer
 
             'display number of nodes
-            Nodes = CInt((X - 1) / 6)
+            Nodes = CInt((crCount - 1) / 6)
 
             NumNodes.Text = Nodes
             Dim recur As Boolean = False
             Dim crloc As Integer 'location of next carriage return
-            Dim Nodea As Integer 'location of starting carriage return 
+            Dim fieldEnd As Integer 'location of the carriage return that ends the field
             crloc = 0
             Dim NodeSerial As String
             For i = 1 To Nodes
@@ -159,8 +159,8 @@ Public Class Form1
                 crloc = ResponseString.IndexOfAny("" & vbCr, crloc) + 1
                 ' The search begins after the first CR, so the serial shown is the second field of
                 ' each record.
-                Nodea = ResponseString.IndexOfAny("" & vbCr, crloc)
-                NodeSerial = ResponseString.Substring(crloc, Nodea - crloc)
+                fieldEnd = ResponseString.IndexOfAny("" & vbCr, crloc)
+                NodeSerial = ResponseString.Substring(crloc, fieldEnd - crloc)
                 ' Short serials are zero-filled to eight characters, e.g. "1A2B" becomes
                 ' "00001A2B".
                 NodeSerial = NodeSerial.PadLeft(8, "0")
@@ -169,9 +169,9 @@ Public Class Form1
                 Call Me.Refresh()
 
                 'Get Node Name
-                crloc = Nodea + 1
-                Nodea = ResponseString.IndexOfAny("" & vbCr, crloc)
-                NodeTextBox1.Text = NodeTextBox1.Text & ResponseString.Substring(crloc, Nodea - crloc)
+                crloc = fieldEnd + 1
+                fieldEnd = ResponseString.IndexOfAny("" & vbCr, crloc)
+                NodeTextBox1.Text = NodeTextBox1.Text & ResponseString.Substring(crloc, fieldEnd - crloc)
                 'Add Carriage return
                 NodeTextBox1.Text = NodeTextBox1.Text & vbCrLf
                 Call Me.Refresh()
