@@ -156,10 +156,10 @@ Public Class Form1
 
                 'Begin reading node info and displaying it in the Terminal textbox
                 'Get serial Number
-                crloc = ResponseString.IndexOfAny("" & vbCr, crloc) + 1
+                crloc = ResponseString.IndexOfAny(vbCr, crloc) + 1
                 ' The search begins after the first CR, so the serial shown is the second field of
                 ' each record.
-                fieldEnd = ResponseString.IndexOfAny("" & vbCr, crloc)
+                fieldEnd = ResponseString.IndexOfAny(vbCr, crloc)
                 NodeSerial = ResponseString.Substring(crloc, fieldEnd - crloc)
                 ' Short serials are zero-filled to eight characters, e.g. "1A2B" becomes
                 ' "00001A2B".
@@ -170,17 +170,17 @@ Public Class Form1
 
                 'Get Node Name
                 crloc = fieldEnd + 1
-                fieldEnd = ResponseString.IndexOfAny("" & vbCr, crloc)
+                fieldEnd = ResponseString.IndexOfAny(vbCr, crloc)
                 NodeTextBox1.Text = NodeTextBox1.Text & ResponseString.Substring(crloc, fieldEnd - crloc)
                 'Add Carriage return
                 NodeTextBox1.Text = NodeTextBox1.Text & vbCrLf
                 Call Me.Refresh()
 
                 'Skip until next node is read
-                crloc = ResponseString.IndexOfAny("" & vbCr, crloc) + 1
+                crloc = ResponseString.IndexOfAny(vbCr, crloc) + 1
                 ' These offsets depend on the fixed record layout; any change in the response
                 ' format misaligns every later node.
-                crloc = ResponseString.IndexOfAny("" & vbCr, crloc) + 4
+                crloc = ResponseString.IndexOfAny(vbCr, crloc) + 4
             Next
 
 
