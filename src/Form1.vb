@@ -144,7 +144,6 @@ Public Class Form1
             Nodes = CInt((crCount - 1) / 6)
 
             NumNodes.Text = Nodes
-            Dim recur As Boolean = False
             Dim crloc As Integer 'location of next carriage return
             Dim fieldEnd As Integer 'location of the carriage return that ends the field
             crloc = 0
