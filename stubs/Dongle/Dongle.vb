@@ -11,15 +11,11 @@ Module Dongle
             Dim buffer(255) As Byte
             Do
                 For Each c As Char In Text.Encoding.ASCII.GetString(buffer, 0, port.Read(buffer, 0, buffer.Length))
-                    If c = vbCr Then
+                    If c <> vbCr AndAlso c <> vbLf Then command &= c
+                    ' A command ends at its CR, except "+++", which has none.
+                    If c = vbCr OrElse command = "+++" Then
                         Reply(port, Answer(command, args(1)))
                         command = ""
-                    ElseIf c <> vbLf Then
-                        command &= c
-                        If command = "+++" Then
-                            Reply(port, Answer(command, args(1)))
-                            command = ""
-                        End If
                     End If
                 Next
             Loop
